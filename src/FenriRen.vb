@@ -263,10 +263,12 @@ ErrHandler:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' The first check brings both flags up to the services' states (a start or stop button
+        ' changes a state but not its flag); flipping them then makes the next CheckService see a
+        ' change, so it logs the current state of each service again into the cleared box.
+        CheckService()
         TextBox_status.Text = ""
         If MYSQL_STATE = True Then
-            ' Flipping both flags makes the next CheckService see a change, so it logs the current
-            ' state of each service again into the cleared box.
             MYSQL_STATE = False
         Else
             MYSQL_STATE = True

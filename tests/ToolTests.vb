@@ -1,0 +1,48 @@
+Imports System.IO.Compression
+Imports System.Text.RegularExpressions
+
+' Jobs 9 and 10, the backups with 7-Zip, and job 12 with _CMD, the services console through cmd.
+Public Class ToolTests
+    <Theory>
+    <InlineData("Button3", "www", "web")>
+    <InlineData("Button4", "data/weltelio", "data")>
+    Public Sub Backup_button_archives_its_folder_before_it_logs_the_archive(button As String, folder As String, kind As String)
+        NewStore()
+        Directory.CreateDirectory(Path.Combine(InstallFolder, folder))
+        File.WriteAllText(Path.Combine(InstallFolder, folder, kind & ".txt"), kind)
+        Using form = Shown()
+            CType(form.Controls.Find(button, True)(0), Button).PerformClick()
+            Dim archive = Regex.Match(form.TextBox_status.Text, "已备份至(.+?)\r?\n?$").Groups(1).Value.Replace("\"c, "/"c)
+            Assert.Matches("/backup/\d{8}/" & kind & "/\d{6}\.zip$", archive)
+            Using zip = ZipFile.OpenRead(archive)
+                Assert.Contains(zip.Entries, Function(entry) entry.FullName = Path.GetFileName(folder) & "/" & kind & ".txt")
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CMD_of_services_msc_lists_the_services_with_their_states()
+        NewStore()
+        AddService(Web, "Running", "auto")
+        Using form = Shown()
+            WaitFor(Function() ServiceStore.Exists(Data))
+            Dim output As String = form._CMD("services.msc")
+            Assert.Contains(Web & vbTab & "Running", output)
+            Assert.Contains(Data & vbTab & "Stopped", output)
+            form.Button6.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CMD_returns_False_when_cmd_cannot_be_started()
+        Dim searchPath = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", "/nonexistent")
+        Try
+            Using form As New FenriRen()
+                Assert.Equal(Of Object)(False, form._CMD("services.msc"))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searchPath)
+        End Try
+    End Sub
+End Class
