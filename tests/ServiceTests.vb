@@ -10,9 +10,7 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub Start_buttons_start_services_that_a_stop_left_disabled()
-        NewStore()
-        AddService(Web, "Stopped", "Disabled")
-        AddService(Data, "Stopped", "Disabled")
+        NewStore("Stopped", "Stopped", "Disabled")
         Using sc = Process.Start(New ProcessStartInfo("sc", "start " & Web) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             sc.WaitForExit()
             Assert.NotEqual(0, sc.ExitCode)
@@ -32,9 +30,7 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub Stop_buttons_leave_services_stopped_and_disabled()
-        NewStore()
-        AddService(Web, "Running", "Auto")
-        AddService(Data, "Running", "Auto")
+        NewStore("Running", "Running")
         Using form = Shown()
             form.Button_stopApache.PerformClick()
             form.Button_stopMysql.PerformClick()
@@ -47,9 +43,7 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub Timer_logs_a_change_of_state_once()
-        NewStore()
-        AddService(Web, "Stopped", "Auto")
-        AddService(Data, "Stopped", "Auto")
+        NewStore("Stopped", "Stopped")
         Using form = Shown()
             form.Timer1.Interval = 100
             ServiceStore.SetField(Web, "state", "Running")
@@ -73,9 +67,7 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub Tray_menu_and_icon_control_the_services_and_the_window()
-        NewStore()
-        AddService(Web, "Stopped", "Auto")
-        AddService(Data, "Stopped", "Auto")
+        NewStore("Stopped", "Stopped")
         Dim form = Shown()
         form.startMenuItem.PerformClick()
         WaitFor(Function() StateOf(Web) = "Running/Auto" AndAlso StateOf(Data) = "Running/Auto")

@@ -29,9 +29,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Load_logs_a_running_service_and_sets_the_buttons_to_the_states()
-        NewStore()
-        AddService(Web, "Running", "auto")
-        AddService(Data, "Stopped", "auto")
+        NewStore("Running", "Stopped")
         Using form = Shown()
             Assert.Contains(Web & "正在运行", form.TextBox_status.Text)
             Assert.DoesNotContain(Data, form.TextBox_status.Text)

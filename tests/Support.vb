@@ -8,14 +8,16 @@ Friend Module Support
     Public Const Web = "WELTELIO_WEB", Data = "WELTELIO_DATA"
     Public ReadOnly InstallFolder As String = AppDomain.CurrentDomain.BaseDirectory
 
-    ''' <summary>Points sc, WbemScripting and services.msc at a new, empty service store.</summary>
-    Public Sub NewStore()
+    ''' <summary>
+    ''' Points sc, WbemScripting and services.msc at a new service store, holding each service
+    ''' whose state is given, with that state and the start type.
+    ''' </summary>
+    Public Sub NewStore(Optional webState As String = Nothing, Optional dataState As String = Nothing, Optional start As String = "Auto")
         Environment.SetEnvironmentVariable("FENRIREN_SERVICES", Path.Combine(Path.GetTempPath(), "fenriren-test-" & Guid.NewGuid().ToString("N")))
-    End Sub
-
-    Public Sub AddService(name As String, state As String, start As String)
-        ServiceStore.Create(name, "", start)
-        ServiceStore.SetField(name, "state", state)
+        For Each service In {(Web, webState), (Data, dataState)}.Where(Function(s) s.Item2 IsNot Nothing)
+            ServiceStore.Create(service.Item1, "", start)
+            ServiceStore.SetField(service.Item1, "state", service.Item2)
+        Next
     End Sub
 
     ''' <summary>A service's state and start type, as "Running/Auto".</summary>

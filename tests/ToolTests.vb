@@ -22,8 +22,7 @@ Public Class ToolTests
 
     <Fact>
     Public Sub CMD_of_services_msc_lists_the_services_with_their_states()
-        NewStore()
-        AddService(Web, "Running", "auto")
+        NewStore("Running")
         Using form = Shown()
             WaitFor(Function() ServiceStore.Exists(Data))
             Dim output As String = form._CMD("services.msc")
