@@ -57,7 +57,6 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub Failed_query_logs_that_the_service_is_missing_and_leaves_the_buttons()
-        NewStore()
         Environment.SetEnvironmentVariable("FENRIREN_SERVICES", Path.GetTempFileName())
         Using form = Shown()
             Assert.EndsWith("服务不存在!", form.TextBox_status.Text)

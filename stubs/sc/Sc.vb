@@ -3,10 +3,6 @@
 ' program. Options are written as in Windows: "start= auto", the name and its value apart.
 Module Sc
     Function Main(args As String()) As Integer
-        If args.Length < 2 Then
-            Console.WriteLine("usage: sc create NAME binpath= PATH start= TYPE | sc config NAME start= TYPE | sc start NAME | sc stop NAME")
-            Return 1
-        End If
         Dim verb = args(0).ToLowerInvariant(), name = args(1)
         Dim options As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         For i = 2 To args.Length - 2 Step 2
