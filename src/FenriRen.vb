@@ -9,22 +9,24 @@ Public Class FenriRen
 
     Public Declare Function OpenProcess Lib "kernel32" _
         Alias "OpenProcess" _
-            (ByVal dwDesiredAccess As Long, _
-            ByVal bInheritHandle As Long, _
-            ByVal dwProcessId As Long) As Long
+            (ByVal dwDesiredAccess As Integer, _
+            ByVal bInheritHandle As Integer, _
+            ByVal dwProcessId As Integer) As IntPtr
 
 
     Public Declare Function WaitForSingleObject Lib "kernel32" _
-        (ByVal hHandle As Long, _
-        ByVal dwMilliseconds As Long) As Long
+        (ByVal hHandle As IntPtr, _
+        ByVal dwMilliseconds As Integer) As Integer
+
+    Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As IntPtr) As Integer
 
     Private Const SYNCHRONIZE = &H100000
-    Private Const INFINITE = &HFFFF
+    Private Const INFINITE = &HFFFFFFFF
 
     Private Sub FenriRen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The window is only hidden, and the program stays in the tray. exitMenuItem sets isclose
-        ' before Close so that the form really closes.
-        If isclose = False Then '不真的退出,只是隐藏  
+        ' A close only hides the window, and the program stays in the tray. exitMenuItem sets isclose
+        ' before Close so that the form really closes; a logoff or shutdown closes it too.
+        If isclose = False And e.CloseReason <> CloseReason.WindowsShutDown Then '不真的退出,只是隐藏  
             e.Cancel = True
             Me.Hide()
         End If
@@ -41,7 +43,7 @@ Public Class FenriRen
         '读取主页地址
         Dim ApachePort As Integer
         DIM INIfile = Application.StartupPath & "\expfile\init.ini"
-        ApachePort = GetINI("apache", "port", "NULL ", INIfile)
+        ApachePort = GetINI("apache", "port", "80", INIfile)
         If ApachePort <> 80 Then
             myurl = myurl & ":" & ApachePort
         End If
@@ -52,7 +54,7 @@ Public Class FenriRen
     Private Sub ShellProgramAndWait(ByVal ProgramName As String, ByVal str As String, Optional ByVal str2 As String = "执行完成")
         '这个Sub是自定封装的
         Dim hProg As Long
-        Dim hProcess As Long
+        Dim hProcess As IntPtr
         TextBox_status.AppendText("正在执行" & str & "..." & vbNewLine)
         TextBox_status.Refresh()
         ' Shell returns the process id, or 0 if the program could not be started.
@@ -62,6 +64,7 @@ Public Class FenriRen
             ' thread until the program exits, which is why the status box is refreshed beforehand.
             hProcess = OpenProcess(SYNCHRONIZE, 0, hProg)
             WaitForSingleObject(hProcess, INFINITE)
+            CloseHandle(hProcess)
             TextBox_status.AppendText(str2 & vbNewLine)
         Else
             TextBox_status.AppendText("执行错误:" & ProgramName & vbNewLine)
@@ -122,12 +125,12 @@ Public Class FenriRen
         If trySetup < 3 Then
             '尝试次数加1
             trySetup += 1
-            execStrDirectory = System.Environment.CurrentDirectory
+            execStrDirectory = Application.StartupPath
             If APACHE_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= " & execStrDirectory & "\App\Apache\bin\httpd.exe start= auto ", vbMinimizedFocus)
+                shell("sc create " & SERVER_NAME & " binpath= """ & execStrDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
             End If
             If MYSQL_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= " & execStrDirectory & "\App\MySQL\bin\mysqld-nt.exe start= auto ", vbMinimizedFocus)
+                shell("sc create " & SERVER_NAME & " binpath= """ & execStrDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
             End If
         End If
         Return True
@@ -320,21 +323,22 @@ ErrHandler:
     ''' </summary>
     Public Function _CMD(ByVal Data As String)
         Try
-            Dim Xios As New Process
-            DIm Ascli As String
-            Xios.StartInfo.FileName = "cmd.exe"
-            Xios.StartInfo.UseShellExecute = False
-            Xios.StartInfo.RedirectStandardInput = True
-            Xios.StartInfo.RedirectStandardOutput = True
-            Xios.StartInfo.RedirectStandardError = True
-            Xios.StartInfo.CreateNoWindow = True
-            Xios.Start()
-            Application.DoEvents()
-            Xios.StandardInput.WriteLine(Data)
-            ' Exit ends cmd, so ReadToEnd can return. Without it the call would never finish.
-            Xios.StandardInput.WriteLine("Exit")
-            Ascli = Xios.StandardOutput.ReadToEnd
-            Return Ascli
+            Using Xios As New Process
+                DIm Ascli As String
+                Xios.StartInfo.FileName = "cmd.exe"
+                Xios.StartInfo.UseShellExecute = False
+                Xios.StartInfo.RedirectStandardInput = True
+                Xios.StartInfo.RedirectStandardOutput = True
+                Xios.StartInfo.RedirectStandardError = True
+                Xios.StartInfo.CreateNoWindow = True
+                Xios.Start()
+                Application.DoEvents()
+                Xios.StandardInput.WriteLine(Data)
+                ' Exit ends cmd, so ReadToEnd can return. Without it the call would never finish.
+                Xios.StandardInput.WriteLine("Exit")
+                Ascli = Xios.StandardOutput.ReadToEnd
+                Return Ascli
+            End Using
         Catch ex As Exception
             Return False
         End Try

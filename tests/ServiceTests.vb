@@ -75,6 +75,9 @@ Public Class ServiceTests
 
         form.Close()
         Assert.False(form.Visible Or form.IsDisposed)
+        Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+        GetType(Form).GetMethod("OnFormClosing", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {shutdown})
+        Assert.False(shutdown.Cancel)
         form.showMenuItem.PerformClick()
         Assert.True(form.Visible)
         form.Hide()

@@ -1,18 +1,23 @@
 ' Job 1, the start (with the home page address that jobs 8 and 11 use), and job 15's INI calls.
 Public Class StartTests
     <Theory>
-    <InlineData("8080", "http://localhost:8080")>
-    <InlineData("80", "http://localhost")>
-    Public Sub Load_creates_the_missing_services_and_reads_the_home_page_port(port As String, homePage As String)
+    <InlineData("port=8080", "http://localhost:8080")>
+    <InlineData("port=80", "http://localhost")>
+    <InlineData("", "http://localhost")>
+    Public Sub Load_creates_the_missing_services_and_reads_the_home_page_port(portLine As String, homePage As String)
         NewStore()
-        Dim ini = Path.Combine(InstallFolder, "expfile", "init.ini")
-        File.WriteAllText(ini, "[apache]" & vbCrLf & "port=" & port & vbCrLf)
+        Dim ini = Path.Combine(InstallFolder, "expfile", "init.ini"), workingFolder = Environment.CurrentDirectory
+        File.WriteAllText(ini, "[apache]" & vbCrLf & portLine & vbCrLf)
+        Environment.CurrentDirectory = Path.GetTempPath()
         Try
             Using form = Shown()
                 Assert.Equal(homePage, form.myurl)
                 WaitFor(Function() StateOf(Web) = "Stopped/auto" AndAlso StateOf(Data) = "Stopped/auto")
+                Assert.Equal({Application.StartupPath & "\App\Apache\bin\httpd.exe", Application.StartupPath & "\App\MySQL\bin\mysqld-nt.exe"},
+                             {ServiceStore.GetField(Web, "binpath"), ServiceStore.GetField(Data, "binpath")})
             End Using
         Finally
+            Environment.CurrentDirectory = workingFolder
             File.WriteAllText(ini, "[apache]" & vbCrLf & "port=80" & vbCrLf)
         End Try
     End Sub

@@ -27,7 +27,12 @@ Friend Module Support
 
     Public Function Shown(Optional form As FenriRen = Nothing) As FenriRen
         form = If(form, New FenriRen())
+        Dim thrown As Exception = Nothing
+        Dim record As Threading.ThreadExceptionEventHandler = Sub(sender, e) thrown = e.Exception
+        AddHandler Application.ThreadException, record
         form.Show()
+        RemoveHandler Application.ThreadException, record
+        Assert.Null(thrown)
         Return form
     End Function
 

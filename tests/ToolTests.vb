@@ -1,4 +1,5 @@
 Imports System.IO.Compression
+Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ' Jobs 9 and 10, the backups with 7-Zip, and job 12 with _CMD, the services console through cmd.
@@ -17,6 +18,15 @@ Public Class ToolTests
             Using zip = ZipFile.OpenRead(archive)
                 Assert.Contains(zip.Entries, Function(entry) entry.FullName = Path.GetFileName(folder) & "/" & kind & ".txt")
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Backup_waits_for_an_archiver_that_runs_over_a_minute()
+        Using form = Shown()
+            Dim watch = Stopwatch.StartNew()
+            GetType(FenriRen).GetMethod("ShellProgramAndWait", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {"sleep 70", "网站备份", "已备份"})
+            Assert.True(watch.Elapsed.TotalSeconds >= 69, watch.Elapsed.ToString())
         End Using
     End Sub
 

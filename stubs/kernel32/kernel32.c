@@ -1,8 +1,8 @@
 /* Stand-in for the parts of Windows' kernel32.dll that the form declares, built into
    libkernel32.so beside fenriRen.exe: INI files (GetPrivateProfileStringA,
    WritePrivateProfileStringA; sections and keys in any case, backslashes in the path taken as
-   Windows separators) and waiting for a process (OpenProcess, WaitForSingleObject; the handle
-   is the process id). VB's Long is 64-bit. */
+   Windows separators) and waiting for a process (OpenProcess, WaitForSingleObject, CloseHandle;
+   the handle is the process id, so closing it frees nothing). */
 #include <ctype.h>
 #include <signal.h>
 #include <stdint.h>
@@ -127,17 +127,22 @@ static int alive(int64_t pid)
     return state && state[1] && state[2] != 'Z'; /* a zombie has ended */
 }
 
-int64_t OpenProcess(int64_t access, int64_t inherit, int64_t pid)
+intptr_t OpenProcess(uint32_t access, int32_t inherit, uint32_t pid)
 {
     return alive(pid) ? pid : 0;
 }
 
-int64_t WaitForSingleObject(int64_t handle, int64_t milliseconds)
+int32_t CloseHandle(intptr_t handle)
+{
+    return handle != 0;
+}
+
+uint32_t WaitForSingleObject(intptr_t handle, uint32_t milliseconds)
 {
     struct timespec tick = {0, 10 * 1000 * 1000};
     int64_t waited;
     for (waited = 0; alive(handle); waited += 10) {
-        if ((uint32_t)milliseconds != INFINITE && waited >= milliseconds)
+        if (milliseconds != INFINITE && waited >= milliseconds)
             return WAIT_TIMEOUT;
         nanosleep(&tick, NULL);
     }
