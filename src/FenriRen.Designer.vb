@@ -44,12 +44,12 @@ Partial Class FenriRen
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.exitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.Button6 = New System.Windows.Forms.Button()
-        Me.Button5 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Button_viewServices = New System.Windows.Forms.Button()
+        Me.Button_findUpdate = New System.Windows.Forms.Button()
+        Me.Button_backupData = New System.Windows.Forms.Button()
+        Me.Button_backupWeb = New System.Windows.Forms.Button()
+        Me.Button_openHome = New System.Windows.Forms.Button()
+        Me.Button_refresh = New System.Windows.Forms.Button()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.WebBrowser_reload = New System.Windows.Forms.WebBrowser()
         Me.GroupBox1.SuspendLayout()
@@ -220,12 +220,12 @@ Partial Class FenriRen
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.Button6)
-        Me.GroupBox2.Controls.Add(Me.Button5)
-        Me.GroupBox2.Controls.Add(Me.Button4)
-        Me.GroupBox2.Controls.Add(Me.Button3)
-        Me.GroupBox2.Controls.Add(Me.Button2)
-        Me.GroupBox2.Controls.Add(Me.Button1)
+        Me.GroupBox2.Controls.Add(Me.Button_viewServices)
+        Me.GroupBox2.Controls.Add(Me.Button_findUpdate)
+        Me.GroupBox2.Controls.Add(Me.Button_backupData)
+        Me.GroupBox2.Controls.Add(Me.Button_backupWeb)
+        Me.GroupBox2.Controls.Add(Me.Button_openHome)
+        Me.GroupBox2.Controls.Add(Me.Button_refresh)
         Me.GroupBox2.Location = New System.Drawing.Point(272, 180)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(226, 114)
@@ -233,59 +233,59 @@ Partial Class FenriRen
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "IBOS相关操作"
         '
-        'Button6
+        'Button_viewServices
         '
-        Me.Button6.Location = New System.Drawing.Point(120, 79)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(95, 23)
-        Me.Button6.TabIndex = 5
-        Me.Button6.Text = "查看win服务"
-        Me.Button6.UseVisualStyleBackColor = True
+        Me.Button_viewServices.Location = New System.Drawing.Point(120, 79)
+        Me.Button_viewServices.Name = "Button_viewServices"
+        Me.Button_viewServices.Size = New System.Drawing.Size(95, 23)
+        Me.Button_viewServices.TabIndex = 5
+        Me.Button_viewServices.Text = "查看win服务"
+        Me.Button_viewServices.UseVisualStyleBackColor = True
         '
-        'Button5
+        'Button_findUpdate
         '
-        Me.Button5.Location = New System.Drawing.Point(14, 79)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(95, 23)
-        Me.Button5.TabIndex = 4
-        Me.Button5.Text = "查找升级补丁"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.Button_findUpdate.Location = New System.Drawing.Point(14, 79)
+        Me.Button_findUpdate.Name = "Button_findUpdate"
+        Me.Button_findUpdate.Size = New System.Drawing.Size(95, 23)
+        Me.Button_findUpdate.TabIndex = 4
+        Me.Button_findUpdate.Text = "查找升级补丁"
+        Me.Button_findUpdate.UseVisualStyleBackColor = True
         '
-        'Button4
+        'Button_backupData
         '
-        Me.Button4.Location = New System.Drawing.Point(120, 50)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(95, 23)
-        Me.Button4.TabIndex = 3
-        Me.Button4.Text = "数据库热备份"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.Button_backupData.Location = New System.Drawing.Point(120, 50)
+        Me.Button_backupData.Name = "Button_backupData"
+        Me.Button_backupData.Size = New System.Drawing.Size(95, 23)
+        Me.Button_backupData.TabIndex = 3
+        Me.Button_backupData.Text = "数据库热备份"
+        Me.Button_backupData.UseVisualStyleBackColor = True
         '
-        'Button3
+        'Button_backupWeb
         '
-        Me.Button3.Location = New System.Drawing.Point(14, 50)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(95, 23)
-        Me.Button3.TabIndex = 2
-        Me.Button3.Text = "网站文件备份"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.Button_backupWeb.Location = New System.Drawing.Point(14, 50)
+        Me.Button_backupWeb.Name = "Button_backupWeb"
+        Me.Button_backupWeb.Size = New System.Drawing.Size(95, 23)
+        Me.Button_backupWeb.TabIndex = 2
+        Me.Button_backupWeb.Text = "网站文件备份"
+        Me.Button_backupWeb.UseVisualStyleBackColor = True
         '
-        'Button2
+        'Button_openHome
         '
-        Me.Button2.Location = New System.Drawing.Point(120, 21)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(95, 23)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "打开IBOS主页"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.Button_openHome.Location = New System.Drawing.Point(120, 21)
+        Me.Button_openHome.Name = "Button_openHome"
+        Me.Button_openHome.Size = New System.Drawing.Size(95, 23)
+        Me.Button_openHome.TabIndex = 1
+        Me.Button_openHome.Text = "打开IBOS主页"
+        Me.Button_openHome.UseVisualStyleBackColor = True
         '
-        'Button1
+        'Button_refresh
         '
-        Me.Button1.Location = New System.Drawing.Point(14, 21)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(95, 23)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "刷新服务状态"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.Button_refresh.Location = New System.Drawing.Point(14, 21)
+        Me.Button_refresh.Name = "Button_refresh"
+        Me.Button_refresh.Size = New System.Drawing.Size(95, 23)
+        Me.Button_refresh.TabIndex = 0
+        Me.Button_refresh.Text = "刷新服务状态"
+        Me.Button_refresh.UseVisualStyleBackColor = True
         '
         'Timer1
         '
@@ -302,7 +302,7 @@ Partial Class FenriRen
         '
         'FenriRen
         '
-        Me.AcceptButton = Me.Button1
+        Me.AcceptButton = Me.Button_refresh
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(509, 432)
@@ -339,12 +339,12 @@ Partial Class FenriRen
     Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button6 As System.Windows.Forms.Button
-    Friend WithEvents Button5 As System.Windows.Forms.Button
-    Friend WithEvents Button4 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button_viewServices As System.Windows.Forms.Button
+    Friend WithEvents Button_findUpdate As System.Windows.Forms.Button
+    Friend WithEvents Button_backupData As System.Windows.Forms.Button
+    Friend WithEvents Button_backupWeb As System.Windows.Forms.Button
+    Friend WithEvents Button_openHome As System.Windows.Forms.Button
+    Friend WithEvents Button_refresh As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents showMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -265,7 +265,7 @@ ErrHandler:
         CheckService()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button_refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_refresh.Click
         ' The first check brings both flags up to the services' states (a start or stop button
         ' changes a state but not its flag); flipping them then makes the next CheckService see a
         ' change, so it logs the current state of each service again into the cleared box.
@@ -284,12 +284,12 @@ ErrHandler:
         CheckService()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button_openHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_openHome.Click
         'iBOS主页
         Process.Start(myurl)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button_backupWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_backupWeb.Click
         '备份网站文件
         Dim BackupFileTo
         ' The archive path has the form backup\yyyyMMdd\web\HHmmss.zip, so two backups in the same
@@ -299,20 +299,20 @@ ErrHandler:
     End Sub
 
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Button_backupData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_backupData.Click
         '备份数据库文件
         Dim BackupFileTo
         BackupFileTo = Application.StartupPath & "\backup\" & Now.ToString("yyyyMMdd") & "\data\" & Now.toString("HHmmss") & ".zip"
         ShellProgramAndWait("""" & Application.StartupPath & "\expfile\7za.exe"" a """ & BackupFileTo & """ """ & Application.StartupPath & "\data\weltelio""", "网站备份", "已备份至" & BackupFileTo)
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+    Private Sub Button_findUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_findUpdate.Click
         '查找升级补丁
         Dim updateUrl As Object = "http://www.vendor.example"
         Process.Start(updateUrl)
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub Button_viewServices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_viewServices.Click
         '查找系统服务
         _CMD("services.msc")
     End Sub

@@ -20,7 +20,7 @@ Public Class ServiceTests
             form.Button_startApache.PerformClick()
             form.Button_startMysql.PerformClick()
             WaitFor(Function() StateOf(Web) = "Running/Auto" AndAlso StateOf(Data) = "Running/Auto")
-            form.Button1.PerformClick()
+            form.Button_refresh.PerformClick()
             Assert.DoesNotContain("正在启动", form.TextBox_status.Text)
             Assert.Contains(Web & "正在运行", form.TextBox_status.Text)
             Assert.Contains(Data & "正在运行", form.TextBox_status.Text)
@@ -35,7 +35,7 @@ Public Class ServiceTests
             form.Button_stopApache.PerformClick()
             form.Button_stopMysql.PerformClick()
             WaitFor(Function() StateOf(Web) = "Stopped/Disabled" AndAlso StateOf(Data) = "Stopped/Disabled")
-            form.Button1.PerformClick()
+            form.Button_refresh.PerformClick()
             Assert.Equal(2, form.TextBox_status.Lines.Count(Function(line) line.EndsWith("已停止")))
             AssertButtons(form, False, False)
         End Using

@@ -5,8 +5,8 @@ Imports System.Text.RegularExpressions
 ' Jobs 9 and 10, the backups with 7-Zip, and job 12 with _CMD, the services console through cmd.
 Public Class ToolTests
     <Theory>
-    <InlineData("Button3", "www", "web")>
-    <InlineData("Button4", "data/weltelio", "data")>
+    <InlineData("Button_backupWeb", "www", "web")>
+    <InlineData("Button_backupData", "data/weltelio", "data")>
     Public Sub Backup_button_archives_its_folder_before_it_logs_the_archive(button As String, folder As String, kind As String)
         NewStore()
         Directory.CreateDirectory(Path.Combine(InstallFolder, folder))
@@ -38,7 +38,7 @@ Public Class ToolTests
             Dim output As String = form._CMD("services.msc")
             Assert.Contains(Web & vbTab & "Running", output)
             Assert.Contains(Data & vbTab & "Stopped", output)
-            form.Button6.PerformClick()
+            form.Button_viewServices.PerformClick()
         End Using
     End Sub
 
