@@ -51,21 +51,21 @@ Public Class FenriRen
 
 
     '同步运行程序
-    Private Sub ShellProgramAndWait(ByVal ProgramName As String, ByVal str As String, Optional ByVal str2 As String = "执行完成")
+    Private Sub ShellProgramAndWait(ByVal ProgramName As String, ByVal taskName As String, Optional ByVal doneMessage As String = "执行完成")
         '这个Sub是自定封装的
-        Dim hProg As Long
+        Dim processId As Long
         Dim hProcess As IntPtr
-        TextBox_status.AppendText("正在执行" & str & "..." & vbNewLine)
+        TextBox_status.AppendText("正在执行" & taskName & "..." & vbNewLine)
         TextBox_status.Refresh()
         ' Shell returns the process id, or 0 if the program could not be started.
-        hProg = Shell(ProgramName, vbHide)
-        If hProg Then
+        processId = Shell(ProgramName, vbHide)
+        If processId Then
             ' SYNCHRONIZE is the access right WaitForSingleObject needs. The wait blocks the UI
             ' thread until the program exits, which is why the status box is refreshed beforehand.
-            hProcess = OpenProcess(SYNCHRONIZE, 0, hProg)
+            hProcess = OpenProcess(SYNCHRONIZE, 0, processId)
             WaitForSingleObject(hProcess, INFINITE)
             CloseHandle(hProcess)
-            TextBox_status.AppendText(str2 & vbNewLine)
+            TextBox_status.AppendText(doneMessage & vbNewLine)
         Else
             TextBox_status.AppendText("执行错误:" & ProgramName & vbNewLine)
         End If
@@ -117,7 +117,7 @@ Public Class FenriRen
 
     '还原/创建服务
     Public Function SetupNTService(ByVal SERVER_NAME)
-        Dim execStrDirectory
+        Dim installDirectory
         On Error Resume Next
         ' This caps creation at three attempts per run of the program. CheckService calls it on
         ' every check while a service is missing, so without the cap sc create would repeat every
@@ -125,12 +125,12 @@ Public Class FenriRen
         If trySetup < 3 Then
             '尝试次数加1
             trySetup += 1
-            execStrDirectory = Application.StartupPath
+            installDirectory = Application.StartupPath
             If APACHE_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= """ & execStrDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
+                shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
             End If
             If MYSQL_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= """ & execStrDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
+                shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
             End If
         End If
         Return True
@@ -318,26 +318,26 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' This runs Data in a hidden cmd and returns its output text, or False if the process could
-    ''' not be run.
+    ''' This runs CommandLine in a hidden cmd and returns its output text, or False if the process
+    ''' could not be run.
     ''' </summary>
-    Public Function _CMD(ByVal Data As String)
+    Public Function _CMD(ByVal CommandLine As String)
         Try
-            Using Xios As New Process
-                DIm Ascli As String
-                Xios.StartInfo.FileName = "cmd.exe"
-                Xios.StartInfo.UseShellExecute = False
-                Xios.StartInfo.RedirectStandardInput = True
-                Xios.StartInfo.RedirectStandardOutput = True
-                Xios.StartInfo.RedirectStandardError = True
-                Xios.StartInfo.CreateNoWindow = True
-                Xios.Start()
+            Using cmdProcess As New Process
+                DIm output As String
+                cmdProcess.StartInfo.FileName = "cmd.exe"
+                cmdProcess.StartInfo.UseShellExecute = False
+                cmdProcess.StartInfo.RedirectStandardInput = True
+                cmdProcess.StartInfo.RedirectStandardOutput = True
+                cmdProcess.StartInfo.RedirectStandardError = True
+                cmdProcess.StartInfo.CreateNoWindow = True
+                cmdProcess.Start()
                 Application.DoEvents()
-                Xios.StandardInput.WriteLine(Data)
+                cmdProcess.StandardInput.WriteLine(CommandLine)
                 ' Exit ends cmd, so ReadToEnd can return. Without it the call would never finish.
-                Xios.StandardInput.WriteLine("Exit")
-                Ascli = Xios.StandardOutput.ReadToEnd
-                Return Ascli
+                cmdProcess.StandardInput.WriteLine("Exit")
+                output = cmdProcess.StandardOutput.ReadToEnd
+                Return output
             End Using
         Catch ex As Exception
             Return False
@@ -345,20 +345,17 @@ ErrHandler:
 
     End Function
 
-    Public Function GetINI(ByVal Section As String, ByVal AppName As String, ByVal lpDefault As String, ByVal FileName As String) As String
+    Public Function GetINI(ByVal Section As String, ByVal KeyName As String, ByVal lpDefault As String, ByVal FileName As String) As String
         Dim Temp As String
         ' The buffer is 256 characters, so a value longer than 255 is cut off. The result is taken
         ' up to the first null that the API writes.
         Temp = LSet(Temp, 256)
-        GetPrivateProfileString(Section, AppName, lpDefault, Temp, Len(Temp), FileName)
+        GetPrivateProfileString(Section, KeyName, lpDefault, Temp, Len(Temp), FileName)
         GetINI = Strings.Left(Temp, InStr(Temp, Chr(0)) - 1)
     End Function
 
-    ''' <summary>
-    ''' The third argument is the value that gets written, not a default.
-    ''' </summary>
-    Public Function WriteINI(ByVal Section As String, ByVal AppName As String, ByVal lpDefault As String, ByVal FileName As String) As Long
-        WriteINI = WritePrivateProfileString(Section, AppName, lpDefault, FileName)
+    Public Function WriteINI(ByVal Section As String, ByVal KeyName As String, ByVal Value As String, ByVal FileName As String) As Long
+        WriteINI = WritePrivateProfileString(Section, KeyName, Value, FileName)
     End Function
 
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
