@@ -1,4 +1,4 @@
-Imports system.IO
+Imports System.IO
 Public Class FenriRen
 
     Public APACHE_NAME, MYSQL_NAME As String
@@ -33,7 +33,7 @@ Public Class FenriRen
     End Sub
 
 
-    Private Sub fenriRen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FenriRen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' These names must match the names that SetupNTService passes to sc create and that
         ' CheckService queries.
         APACHE_NAME = "WELTELIO_WEB"
@@ -42,7 +42,7 @@ Public Class FenriRen
 
         '读取主页地址
         Dim ApachePort As Integer
-        DIM INIfile = Application.StartupPath & "\expfile\init.ini"
+        Dim INIfile = Application.StartupPath & "\expfile\init.ini"
         ApachePort = GetINI("apache", "port", "80", INIfile)
         If ApachePort <> 80 Then
             myurl = myurl & ":" & ApachePort
@@ -103,7 +103,7 @@ Public Class FenriRen
         ' and sc start refuses a disabled service. The one-second pause lets the config change
         ' apply before the start is sent.
         Shell("sc config " & SERVER_NAME & " start= Auto", vbHide)
-        System.Threading.Thread.sleep(1000)
+        System.Threading.Thread.Sleep(1000)
         Shell("sc start " & SERVER_NAME, vbHide)
     End Function
     '卸载NT服务
@@ -127,10 +127,10 @@ Public Class FenriRen
             trySetup += 1
             installDirectory = Application.StartupPath
             If APACHE_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
+                Shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
             End If
             If MYSQL_NAME = SERVER_NAME Then
-                shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
+                Shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
             End If
         End If
         Return True
@@ -147,7 +147,7 @@ Public Class FenriRen
         Dim WMIService As String
         '检查服务状态
         Dim checkTime As String
-        checkTime = Now.toString("[HH:mm:ss]")
+        checkTime = Now.ToString("[HH:mm:ss]")
         ComputerName = "."
         WMIServices = "root\cimv2"
         WMIService = "Win32_Service"
@@ -194,8 +194,7 @@ Public Class FenriRen
             RecordNum = RecordNum + 1
             If objService.State = "Running" Then
                 If MYSQL_STATE = False Then
-                    TextBox_status.AppendText(checkTime & MYSQL_NAME & "正在运行" & vbNewLine
-                                              )
+                    TextBox_status.AppendText(checkTime & MYSQL_NAME & "正在运行" & vbNewLine)
                 End If
                 MYSQL_STATE = True
                 Button_startMysql.Enabled = False
@@ -242,12 +241,12 @@ ErrHandler:
 
 
     Private Sub showMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles showMenuItem.Click
-        Me.show()
+        Me.Show()
     End Sub
 
     Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
         '双击动作
-        Me.show()
+        Me.Show()
     End Sub
 
     Private Sub NotifyIcon1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
@@ -294,7 +293,7 @@ ErrHandler:
         Dim BackupFileTo
         ' The archive path has the form backup\yyyyMMdd\web\HHmmss.zip, so two backups in the same
         ' second share a name. All paths are quoted so spaces in the install folder survive.
-        BackupFileTo = Application.StartupPath & "\backup\" & Now.ToString("yyyyMMdd") & "\web\" & Now.toString("HHmmss") & ".zip"
+        BackupFileTo = Application.StartupPath & "\backup\" & Now.ToString("yyyyMMdd") & "\web\" & Now.ToString("HHmmss") & ".zip"
         ShellProgramAndWait("""" & Application.StartupPath & "\expfile\7za.exe"" a """ & BackupFileTo & """ """ & Application.StartupPath & "\www""", "网站备份", "已备份至" & BackupFileTo)
     End Sub
 
@@ -302,7 +301,7 @@ ErrHandler:
     Private Sub Button_backupData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_backupData.Click
         '备份数据库文件
         Dim BackupFileTo
-        BackupFileTo = Application.StartupPath & "\backup\" & Now.ToString("yyyyMMdd") & "\data\" & Now.toString("HHmmss") & ".zip"
+        BackupFileTo = Application.StartupPath & "\backup\" & Now.ToString("yyyyMMdd") & "\data\" & Now.ToString("HHmmss") & ".zip"
         ShellProgramAndWait("""" & Application.StartupPath & "\expfile\7za.exe"" a """ & BackupFileTo & """ """ & Application.StartupPath & "\data\weltelio""", "网站备份", "已备份至" & BackupFileTo)
     End Sub
 
@@ -324,7 +323,7 @@ ErrHandler:
     Public Function _CMD(ByVal CommandLine As String)
         Try
             Using cmdProcess As New Process
-                DIm output As String
+                Dim output As String
                 cmdProcess.StartInfo.FileName = "cmd.exe"
                 cmdProcess.StartInfo.UseShellExecute = False
                 cmdProcess.StartInfo.RedirectStandardInput = True
