@@ -8,10 +8,9 @@ Public Class FenriRen
     Public myurl = "http://localhost" '主页地址
 
     Public Declare Function OpenProcess Lib "kernel32" _
-        Alias "OpenProcess" _
-            (ByVal dwDesiredAccess As Integer, _
-            ByVal bInheritHandle As Integer, _
-            ByVal dwProcessId As Integer) As IntPtr
+        (ByVal dwDesiredAccess As Integer, _
+        ByVal bInheritHandle As Integer, _
+        ByVal dwProcessId As Integer) As IntPtr
 
 
     Public Declare Function WaitForSingleObject Lib "kernel32" _
@@ -117,7 +116,6 @@ Public Class FenriRen
 
     '还原/创建服务
     Public Function SetupNTService(ByVal SERVER_NAME)
-        Dim installDirectory
         On Error Resume Next
         ' This caps creation at three attempts per run of the program. CheckService calls it on
         ' every check while a service is missing, so without the cap sc create would repeat every
@@ -125,12 +123,11 @@ Public Class FenriRen
         If trySetup < 3 Then
             '尝试次数加1
             trySetup += 1
-            installDirectory = Application.StartupPath
             If APACHE_NAME = SERVER_NAME Then
-                Shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
+                Shell("sc create " & SERVER_NAME & " binpath= """ & Application.StartupPath & "\App\Apache\bin\httpd.exe"" start= auto ", vbMinimizedFocus)
             End If
             If MYSQL_NAME = SERVER_NAME Then
-                Shell("sc create " & SERVER_NAME & " binpath= """ & installDirectory & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
+                Shell("sc create " & SERVER_NAME & " binpath= """ & Application.StartupPath & "\App\MySQL\bin\mysqld-nt.exe"" start= auto ", vbMinimizedFocus)
             End If
         End If
         Return True
@@ -307,8 +304,7 @@ ErrHandler:
 
     Private Sub Button_findUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_findUpdate.Click
         '查找升级补丁
-        Dim updateUrl As Object = "http://www.vendor.example"
-        Process.Start(updateUrl)
+        Process.Start("http://www.vendor.example")
     End Sub
 
     Private Sub Button_viewServices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_viewServices.Click
@@ -323,7 +319,6 @@ ErrHandler:
     Public Function _CMD(ByVal CommandLine As String)
         Try
             Using cmdProcess As New Process
-                Dim output As String
                 cmdProcess.StartInfo.FileName = "cmd.exe"
                 cmdProcess.StartInfo.UseShellExecute = False
                 cmdProcess.StartInfo.RedirectStandardInput = True
@@ -335,8 +330,7 @@ ErrHandler:
                 cmdProcess.StandardInput.WriteLine(CommandLine)
                 ' Exit ends cmd, so ReadToEnd can return. Without it the call would never finish.
                 cmdProcess.StandardInput.WriteLine("Exit")
-                output = cmdProcess.StandardOutput.ReadToEnd
-                Return output
+                Return cmdProcess.StandardOutput.ReadToEnd
             End Using
         Catch ex As Exception
             Return False
