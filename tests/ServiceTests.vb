@@ -1,7 +1,6 @@
 Imports System.Reflection
 
-' Jobs 2 to 7, 13 and 14: the start and stop buttons, Refresh, the timer, the tray menu and icon,
-' closing to the tray.
+' The start and stop buttons, Refresh, the timer, the tray menu and icon, closing to the tray.
 Public Class ServiceTests
     Private Shared Sub AssertButtons(form As FenriRen, webRunning As Boolean, dataRunning As Boolean)
         Assert.Equal({Not webRunning, webRunning, Not dataRunning, dataRunning},

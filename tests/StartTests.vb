@@ -1,4 +1,4 @@
-' Job 1, the start (with the home page address that jobs 8 and 11 use), and job 15's INI calls.
+' The start, with the home page address that it reads from init.ini, and the INI calls.
 Public Class StartTests
     <Theory>
     <InlineData("port=8080", "http://localhost:8080")>

@@ -2,7 +2,7 @@ Imports System.IO.Compression
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 
-' Jobs 9 and 10, the backups with 7-Zip, and job 12 with _CMD, the services console through cmd.
+' The backups with 7-Zip, and _CMD with the services console through cmd.
 Public Class ToolTests
     <Theory>
     <InlineData("Button_backupWeb", "www", "web")>
