@@ -140,21 +140,21 @@ Public Class FenriRen
         Dim colServices As WbemScripting.SWbemObjectSet
         Dim objServices As WbemScripting.SWbemServices
         Dim ComputerName As String
-        Dim WMIServices As String
-        Dim WMIService As String
+        Dim WMINamespace As String
+        Dim WMIClass As String
         '检查服务状态
         Dim checkTime As String
         checkTime = Now.ToString("[HH:mm:ss]")
         ComputerName = "."
-        WMIServices = "root\cimv2"
-        WMIService = "Win32_Service"
+        WMINamespace = "root\cimv2"
+        WMIClass = "Win32_Service"
         Dim RecordNum As Integer
         RecordNum = 0
         '检查APACHE小旋风  
         objWMI = CreateObject("WbemScripting.SWbemLocator")
-        objServices = objWMI.ConnectServer(ComputerName, WMIServices)
+        objServices = objWMI.ConnectServer(ComputerName, WMINamespace)
         colServices = objServices.ExecQuery _
-("SELECT * FROM " & WMIService & _
+("SELECT * FROM " & WMIClass & _
 " where name='" & APACHE_NAME & "'")
         For Each objService In colServices
             RecordNum = RecordNum + 1
@@ -185,7 +185,7 @@ Public Class FenriRen
         End If
         '检查MYSQL大旋风
         colServices = objServices.ExecQuery _
-("SELECT * FROM " & WMIService & _
+("SELECT * FROM " & WMIClass & _
 " where name='" & MYSQL_NAME & "'")
         For Each objService In colServices
             RecordNum = RecordNum + 1
